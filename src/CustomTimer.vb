@@ -27,12 +27,13 @@ Public Class CustomTimer
         Get
             Dim answ As String
             Dim dif As TimeSpan
-            dif = DateTime.Now - _startTime
-            ' TimeSpan.Hours runs 0 to 23, so whole days drop out: 25 hours elapsed reads "01".
-            If (dif.Hours > 9) Then
-                answ = dif.Hours.ToString
+            dif = ElapsedSpan()
+            ' Whole days count in the hours: 25 hours elapsed reads "25".
+            Dim hours As Integer = dif.Days * 24 + dif.Hours
+            If (hours > 9) Then
+                answ = hours.ToString
             Else
-                answ = "0" + dif.Hours.ToString
+                answ = "0" + hours.ToString
             End If
             Return answ
         End Get
@@ -42,7 +43,7 @@ Public Class CustomTimer
         Get
             Dim answ As String
             Dim dif As TimeSpan
-            dif = DateTime.Now - _startTime
+            dif = ElapsedSpan()
             If (dif.Minutes > 9) Then
                 answ = dif.Minutes.ToString
             Else
@@ -56,7 +57,7 @@ Public Class CustomTimer
         Get
             Dim answ As String
             Dim dif As TimeSpan
-            dif = DateTime.Now - _startTime
+            dif = ElapsedSpan()
             If (dif.Seconds > 9) Then
                 answ = dif.Seconds.ToString
             Else
@@ -70,12 +71,14 @@ Public Class CustomTimer
         Get
             Dim answ As String
             Dim dif As TimeSpan
-            dif = DateTime.Now - _startTime
-            ' Pads to two digits only: 5 ms reads "05", 50 reads "50", 500 reads "500".
-            If (dif.Milliseconds > 9) Then
+            dif = ElapsedSpan()
+            ' Pads to three digits: 5 ms reads "005", 50 reads "050", 500 reads "500".
+            If (dif.Milliseconds > 99) Then
                 answ = dif.Milliseconds.ToString
-            Else
+            ElseIf (dif.Milliseconds > 9) Then
                 answ = "0" + dif.Milliseconds.ToString
+            Else
+                answ = "00" + dif.Milliseconds.ToString
             End If
             Return answ
         End Get
@@ -87,15 +90,24 @@ Public Class CustomTimer
             Dim mm As String
             Dim ss As String
             Dim ms As String
-            ' Each part reads the clock again, so the four parts come from slightly different
-            ' instants.
-            hh = ElapsedHours
-            mm = ElapsedMinutes
-            ss = ElapsedSeconds
-            ms = ElapsedMilliseconds
+            Dim dif As TimeSpan
+            ' One reading of the clock for all four parts, padded as the Elapsed parts are.
+            dif = ElapsedSpan()
+            hh = (dif.Days * 24 + dif.Hours).ToString("00")
+            mm = dif.Minutes.ToString("00")
+            ss = dif.Seconds.ToString("00")
+            ms = dif.Milliseconds.ToString("000")
             Return String.Format("{0}:{1}:{2}:{3}", hh, mm, ss, ms)
         End Get
     End Property
+
+    ' Time from the start to the stop, or to now while the timer runs.
+    Private Function ElapsedSpan() As TimeSpan
+        If (_endTime >= _startTime) Then
+            Return _endTime - _startTime
+        End If
+        Return DateTime.Now - _startTime
+    End Function
 
     Public Overloads Sub Start()
         ' Set before the base starts so no Elapsed event runs before the start time exists.

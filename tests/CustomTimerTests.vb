@@ -31,10 +31,12 @@ Public Class CustomTimerTests
         Assert.True(ticked.Wait(Wait))
         timer.Stop()
         Assert.True(TimeSpan.Parse(timer.EndTime) >= TimeSpan.Parse(timer.StartTime))
+        Dim elapsedAtStop = timer.ElapsedTime
         Thread.Sleep(300)
         Dim afterStop = Volatile.Read(ticks)
         Thread.Sleep(500)
         Assert.Equal(afterStop, Volatile.Read(ticks))
+        Assert.Equal(elapsedAtStop, timer.ElapsedTime)
     End Sub
 
     <Fact>
