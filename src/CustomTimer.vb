@@ -29,7 +29,7 @@ Public Class CustomTimer
             Dim dif As TimeSpan
             dif = ElapsedSpan()
             ' Whole days count in the hours: 25 hours elapsed reads "25".
-            Dim hours As Integer = dif.Days * 24 + dif.Hours
+            Dim hours As Integer = dif.Days * TimeSpan.HoursPerDay + dif.Hours
             If (hours > 9) Then
                 answ = hours.ToString
             Else
@@ -93,7 +93,7 @@ Public Class CustomTimer
             Dim dif As TimeSpan
             ' One reading of the clock for all four parts, padded as the Elapsed parts are.
             dif = ElapsedSpan()
-            hh = (dif.Days * 24 + dif.Hours).ToString("00")
+            hh = (dif.Days * TimeSpan.HoursPerDay + dif.Hours).ToString("00")
             mm = dif.Minutes.ToString("00")
             ss = dif.Seconds.ToString("00")
             ms = dif.Milliseconds.ToString("000")
